@@ -1,0 +1,31 @@
+using Zalrilia.Entities;
+using Zalrilia.Entities.LaBoutique;
+using Zalrilia.Entities.GamingData;
+
+namespace Zalrilia.Business
+{
+    public class GameController
+    {
+        public GameData GameData { get; set; }
+
+        /// <summary>
+        /// Only replaces the player's active monster; GameData must already be set.
+        /// </summary>
+        public void ChangerMonstreActif(MonstreBase monstreActif)
+        {
+            this.GameData.MonstreJoueur = monstreActif;
+        }
+
+        /// <summary>
+        /// Leaves both monsters unchanged; the attack has no effect yet.
+        /// </summary>
+        public void AppliquerElementSurMonstre(ElementBase elementAttaquant, MonstreBase monstreVictime)
+        {
+        }
+
+        /// <summary>
+        /// The item itself applies its effect.
+        /// </summary>
+        public void UtiliserUnItemBoutique(MonstreBase monstre, ItemBoutique item) => item.Utiliser(monstre);               
+    }
+}

@@ -1,0 +1,14 @@
+using Zalrilia.Entities.LaBoutique;
+
+namespace Zalrilia.Entities.GamingData
+{
+    /// <summary>
+    /// State of one fight: the two monsters facing each other plus the player.
+    /// </summary>
+    public class GameData
+    {
+        public MonstreBase MonstreJoueur { get; set; }
+        public MonstreBase MontreOpposant { get; set; }
+        public Gamer Gamer { get; set; }
+    }
+}

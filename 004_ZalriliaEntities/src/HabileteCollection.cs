@@ -1,0 +1,72 @@
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.Linq;
+
+namespace Zalrilia.Entities
+{
+    /// <summary>
+    /// Typed skill collection. Every member forwards to the internal list, so ordering and
+    /// duplicates follow List&lt;T&gt; behaviour.
+    /// </summary>
+    public class HabileteCollection : ICollection<Habilete>
+    {
+        /// <summary>
+        /// The list is never created in this class. It must be assigned before any member is used,
+        /// or that member throws NullReferenceException.
+        /// </summary>
+        internal List<Habilete> Habiletes { get; set; }
+
+        public int Count
+        {
+            get { return Habiletes.Count; }
+        }
+
+        public bool IsReadOnly
+        {
+            get { return ((ICollection<Habilete>)Habiletes).IsReadOnly; }
+        }
+
+        public void Add(Habilete item)
+        {
+            ((ICollection<Habilete>)Habiletes).Add(item);
+        }
+
+        public void Clear()
+        {
+            ((ICollection<Habilete>)Habiletes).Clear();
+        }
+
+        /// <summary>
+        /// No Equals override exists in the Habilete hierarchy, so this compares references, not
+        /// names.
+        /// </summary>
+        public bool Contains(Habilete item)
+        {
+            return ((ICollection<Habilete>)Habiletes).Contains(item);
+        }
+
+        public void CopyTo(Habilete[] array, int arrayIndex)
+        {
+            ((ICollection<Habilete>)Habiletes).CopyTo(array, arrayIndex);
+        }
+
+        public IEnumerator<Habilete> GetEnumerator()
+        {
+            return ((ICollection<Habilete>)Habiletes).GetEnumerator();
+        }
+
+        /// <summary>
+        /// Removes only the first matching reference and returns false when none is found.
+        /// </summary>
+        public bool Remove(Habilete item)
+        {
+            return ((ICollection<Habilete>)Habiletes).Remove(item);
+        }
+
+        IEnumerator IEnumerable.GetEnumerator()
+        {
+            return ((IEnumerable<Habilete>)Habiletes).GetEnumerator();
+        }
+    }
+}

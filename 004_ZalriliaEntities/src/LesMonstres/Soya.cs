@@ -1,0 +1,6 @@
+namespace Zalrilia.Entities.LesMonstres
+{
+    public partial class Soya : MonstreBase
+    {
+    }
+}

@@ -1,0 +1,41 @@
+namespace Zalrilia.Entities
+{
+    /// <summary>
+    /// Stats derived as Base + Prog × level. The inherited properties hold the computed result.
+    /// </summary>
+    public class MonstreCaractActuelle : MonstreCaractModel
+    {
+        internal MonstreCaractModel Prog;
+        internal MonstreCaractModel Base;
+
+        public MonstreCaractActuelle()
+        {
+            Base = new MonstreCaractModel();
+            Prog = new MonstreCaractModel();
+        }
+
+        /// <summary>
+        /// Stores the given references rather than copies, so later edits to those models change
+        /// the next computation.
+        /// </summary>
+        public MonstreCaractActuelle(MonstreCaractModel baseCaracteristique, MonstreCaractModel progression) : this()
+        {
+            Base = baseCaracteristique;
+            Prog = progression;
+        }
+
+        /// <summary>
+        /// Uses the stored Base and Prog fields. For example, Lion at level 3 gets attack 55 + 4×3
+        /// = 67. Level 0 yields the base stats, and int arithmetic wraps silently on overflow.
+        /// </summary>
+        public void UpdateActualCaracteristiques(MonstreCaractModel baseCaracteristique, MonstreCaractModel progression, int niveauXP)
+        {
+            this.Attaque = Base.Attaque + Prog.Attaque * niveauXP;
+            this.Defense = Base.Defense + Prog.Defense * niveauXP;
+            this.PEnergie = Base.PEnergie + Prog.PEnergie * niveauXP;
+            this.PVie = Base.PVie + Prog.PVie * niveauXP;
+            this.RegenPEnergie = Base.RegenPEnergie + Prog.RegenPEnergie * niveauXP;
+            this.Volonte = Base.Volonte + Prog.Volonte * niveauXP;
+        }
+    }
+}

@@ -1,0 +1,15 @@
+namespace Zalrilia.Entities
+{
+    /// <summary>
+    /// Ordered from easiest to hardest. Novice is the default value.
+    /// </summary>
+    public enum NiveauDifficulteCombat
+    {
+        Novice,
+        Debutant,
+        Veterant,
+        Expert,
+        Maitre,
+        Legende
+    }
+}
