@@ -17,10 +17,11 @@ namespace Zalrilia.Business
         }
 
         /// <summary>
-        /// Leaves both monsters unchanged; the attack has no effect yet.
+        /// The element applies its own effect to the victim, through EffectHelper.
         /// </summary>
         public void AppliquerElementSurMonstre(ElementBase elementAttaquant, MonstreBase monstreVictime)
         {
+            EffectHelper.ApplyEffect(elementAttaquant, monstreVictime);
         }
 
         /// <summary>

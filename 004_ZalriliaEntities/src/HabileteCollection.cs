@@ -11,11 +11,7 @@ namespace Zalrilia.Entities
     /// </summary>
     public class HabileteCollection : ICollection<Habilete>
     {
-        /// <summary>
-        /// The list is never created in this class. It must be assigned before any member is used,
-        /// or that member throws NullReferenceException.
-        /// </summary>
-        internal List<Habilete> Habiletes { get; set; }
+        internal List<Habilete> Habiletes { get; set; } = new List<Habilete>();
 
         public int Count
         {

@@ -1,9 +1,12 @@
+using System.Xml.Serialization;
 using Zalrilia.Entities.ElementsDeCombat;
+using Zalrilia.Entities.LesMonstres;
 
 namespace Zalrilia.Entities
 {
     /// <summary> /// Représente le code d'un monstre pour la version de l'application
     /// </summary>
+    [XmlInclude(typeof(Lion)), XmlInclude(typeof(Dorsa)), XmlInclude(typeof(Soya))]
     public abstract class MonstreBase
     {
         int id;
@@ -135,8 +138,8 @@ namespace Zalrilia.Entities
             {
                 energyLevel = value;
                 // Only an exact zero triggers dying, and every such assignment calls FaireMourrir
-                // again; a negative value leaves the state unchanged. Etat must already be set
-                // here, or this throws a NullReferenceException.
+                // again; a negative value leaves the state unchanged. The constructor gives every
+                // monster an Etat.
                 if (energyLevel == 0)
                     Etat.FaireMourrir(AffecteQuand.EnTour, 3);
             }
@@ -271,6 +274,10 @@ namespace Zalrilia.Entities
             // read CaractBase but not CaractProgression.
             CaractBase = DefinirMonstreCaracteristiqueBase();
             CaractProgression = DefinirMonstreCaracteristiqueProgression();
+            int rareteFixe = 0;
+            InitialiserProprieteFixe(ref nom, ref id, ref rareteFixe);
+            rarete = (byte)rareteFixe;
+            etat = new MonstreEtat();
         }
     }
 }

@@ -25,17 +25,17 @@ namespace Zalrilia.Entities
         }
 
         /// <summary>
-        /// Uses the stored Base and Prog fields. For example, Lion at level 3 gets attack 55 + 4×3
+        /// Uses the given base and progression. For example, Lion at level 3 gets attack 55 + 4×3
         /// = 67. Level 0 yields the base stats, and int arithmetic wraps silently on overflow.
         /// </summary>
         public void UpdateActualCaracteristiques(MonstreCaractModel baseCaracteristique, MonstreCaractModel progression, int niveauXP)
         {
-            this.Attaque = Base.Attaque + Prog.Attaque * niveauXP;
-            this.Defense = Base.Defense + Prog.Defense * niveauXP;
-            this.PEnergie = Base.PEnergie + Prog.PEnergie * niveauXP;
-            this.PVie = Base.PVie + Prog.PVie * niveauXP;
-            this.RegenPEnergie = Base.RegenPEnergie + Prog.RegenPEnergie * niveauXP;
-            this.Volonte = Base.Volonte + Prog.Volonte * niveauXP;
+            this.Attaque = baseCaracteristique.Attaque + progression.Attaque * niveauXP;
+            this.Defense = baseCaracteristique.Defense + progression.Defense * niveauXP;
+            this.PEnergie = baseCaracteristique.PEnergie + progression.PEnergie * niveauXP;
+            this.PVie = baseCaracteristique.PVie + progression.PVie * niveauXP;
+            this.RegenPEnergie = baseCaracteristique.RegenPEnergie + progression.RegenPEnergie * niveauXP;
+            this.Volonte = baseCaracteristique.Volonte + progression.Volonte * niveauXP;
         }
     }
 }

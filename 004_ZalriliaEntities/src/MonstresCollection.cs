@@ -10,7 +10,7 @@ namespace Zalrilia.Entities
     /// </summary>
     public class MonstresCollection : ICollection<MonstreBase>
     {
-        private List<MonstreBase> monstres;
+        private List<MonstreBase> monstres = new List<MonstreBase>();
 
         public int Count
         {

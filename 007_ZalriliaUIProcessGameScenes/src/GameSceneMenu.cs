@@ -21,6 +21,7 @@ namespace Zalrilia.UI.Process.GameScenes
 
             TitleStartLabel label = new TitleStartLabel();
             mainUI.Labels.Add(label);
+            this.HudLayers.Add(mainUI);
         }
 
         public class BG : Framework.ZalriliaHudImage
