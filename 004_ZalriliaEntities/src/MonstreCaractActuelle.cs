@@ -15,8 +15,7 @@ namespace Zalrilia.Entities
         }
 
         /// <summary>
-        /// Stores the given references rather than copies, so later edits to those models change
-        /// the next computation.
+        /// Stores the given references rather than copies.
         /// </summary>
         public MonstreCaractActuelle(MonstreCaractModel baseCaracteristique, MonstreCaractModel progression) : this()
         {

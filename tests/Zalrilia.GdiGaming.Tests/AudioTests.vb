@@ -5,7 +5,7 @@ Public Class AudioTests
     Private Shared ReadOnly Update As New GameEngineEventArgs(Nothing, New GameTime(0))
 
     Private Shared Function LoadAudio() As GameAudio
-        TestAssets.WriteWave("zal_short", 0.1)
+        TestAssets.WriteWave("zal_short", 0.5)
         TestAssets.WriteWave("zal_long", 5)
         Dim engine As New GameEngine
         engine.LoadScene(New TestScene)
@@ -23,7 +23,7 @@ Public Class AudioTests
         Assert.True(audio.IsPlaying(first))
         Dim player As AudioPlayer = audio.GetPlayer(first)
 
-        Thread.Sleep(250)
+        Thread.Sleep(700)
         Assert.False(audio.IsPlaying(first))
 
         Dim second As Guid = audio.Play("zal_short", False)
@@ -37,12 +37,12 @@ Public Class AudioTests
         Dim audio As GameAudio = LoadAudio()
         Dim id As Guid = audio.Play("zal_short", True)
         audio.OnUpdate(Update)
-        Thread.Sleep(250)
+        Thread.Sleep(700)
 
         audio.OnUpdate(Update)
 
         Assert.True(audio.IsPlaying(id))
-        Assert.True(audio.GetPlayer(id).Position < TimeSpan.FromSeconds(0.1))
+        Assert.True(audio.GetPlayer(id).Position < TimeSpan.FromSeconds(0.5))
     End Sub
 
     <Fact>
@@ -56,7 +56,7 @@ Public Class AudioTests
         Assert.True(audio.IsPlaying(first))
         Assert.False(audio.IsLoaded(second))
 
-        Thread.Sleep(250)
+        Thread.Sleep(700)
         audio.OnUpdate(Update)
         Assert.True(audio.IsPlaying(second))
     End Sub
