@@ -31,7 +31,6 @@ Namespace System.Windows
 
         Public ReadOnly Property TimeSpan As TimeSpan
             Get
-                If Not _HasTimeSpan Then Throw New InvalidOperationException("This duration has no time span.")
                 Return _TimeSpan
             End Get
         End Property
