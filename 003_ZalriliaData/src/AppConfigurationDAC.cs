@@ -8,8 +8,8 @@ namespace Zalrilia.Data
         static ZalriliaConfigurationContext config;
         
         /// <summary>
-        /// Runs once on first use of the class; a failed read leaves Config null instead of
-        /// throwing.
+        /// Runs once on first use of the class; a failed read makes that first use throw, with the
+        /// configuration error inside.
         /// </summary>
         static AppConfigurationDAC()
         {
@@ -25,15 +25,15 @@ namespace Zalrilia.Data
         public static void ReadSessionConfiguration()
         {
            
-            // Any configuration error is swallowed here, so callers must cope with a null Config.
+            // A configuration error is passed on with its own message and cause.
             try
             {
                 config = new ZalriliaConfigurationContext(ConfigurationManager.AppSettings);
                 
             }
-            catch (Exception )
+            catch (Exception ex)
             {
-                
+                throw new ConfigurationErrorsException(ex.Message, ex);
             }
 
         }

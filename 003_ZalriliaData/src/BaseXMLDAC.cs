@@ -48,8 +48,8 @@ namespace Zalrilia.Data
         }
 
         /// <summary>
-        /// A null Config makes the property access throw, which is rethrown as
-        /// ConfigurationErrorsException.
+        /// A failed configuration read is rethrown as ConfigurationErrorsException, with the
+        /// message of the error at its root.
         /// </summary>
         private static void InitConfig()
         {
@@ -58,10 +58,10 @@ namespace Zalrilia.Data
                 BaseXMLDAC<T>.xmlstoreroot = AppConfigurationDAC.Config.Xmlstoreroot;
 
             }
-            catch (Exception)
+            catch (Exception ex)
             {
                 Console.WriteLine("Probably config not ok.");
-                throw new System.Configuration.ConfigurationErrorsException();
+                throw new System.Configuration.ConfigurationErrorsException(ex.GetBaseException().Message, ex);
             }
         }
 

@@ -12,8 +12,8 @@ Public Class AssetManager
 
     Private Const DEFAULT_ASSET_FOLDER_NAME As String = "Assets"
     ''' <summary>
-    ''' Extensions are matched as substrings of these upper-case lists, so each entry must keep its
-    ''' leading dot.
+    ''' An extension matches when it stands whole in these upper-case lists, between two dots, so
+    ''' each entry must keep its leading dot.
     ''' </summary>
     Private Const VALID_AUDIO_EXTENSIONS As String = ".WAV.MP3.MID"
     Private Const VALID_IMAGE_EXTENSIONS As String = ".BMP.PNG.JPG.TIF.TIFF"
@@ -111,7 +111,7 @@ Public Class AssetManager
         If files.Length > 0 Then
             Dim assetPath As String = files(0)
             Dim ext As String = Path.GetExtension(assetPath).ToUpper()
-            If VALID_IMAGE_EXTENSIONS.Contains(ext) Then
+            If ext.Length > 0 AndAlso (VALID_IMAGE_EXTENSIONS & ".").Contains(ext & ".") Then
                 ' The cached Bitmap is shared by every caller, so disposing it breaks later
                 ' lookups. GDI+ keeps the source file open while the bitmap lives.
                 Dim newImageAsset As Bitmap = CType(Bitmap.FromFile(assetPath), Bitmap)
@@ -239,7 +239,7 @@ Public Class AssetManager
         Dim allFiles() As String = Directory.GetFiles(_AssetPath, "*.*", SearchOption.AllDirectories)
         For Each filePath As String In allFiles
             Dim ext As String = Path.GetExtension(filePath).ToUpper()
-            If VALID_AUDIO_EXTENSIONS.Contains(ext) Then
+            If ext.Length > 0 AndAlso (VALID_AUDIO_EXTENSIONS & ".").Contains(ext & ".") Then
                 ' Audio is keyed by file name without extension. A file with the same name in
                 ' another folder overwrites the earlier entry.
                 Dim assetName As String = Path.GetFileNameWithoutExtension(filePath)
@@ -271,9 +271,8 @@ Public Class AssetManager
 
         'Parse & populate.
         Dim startingContainer = New DictionaryBank(Of String)()
-        ' Splitting on CR leaves the LF of a CRLF pair at the start of the next line, and Trim
-        ' removes it.
-        Dim fileLines() As String = fileContents.Split(ControlChars.Cr)
+        ' CRLF, CR and LF each end a line.
+        Dim fileLines() As String = fileContents.Split({ControlChars.CrLf, ControlChars.Cr, ControlChars.Lf}, StringSplitOptions.None)
         For i As Integer = 0 To fileLines.Count - 1
             Dim line As String = fileLines(i).Trim()
             If line.Length = 0 Then

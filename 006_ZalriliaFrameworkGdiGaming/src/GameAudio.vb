@@ -81,7 +81,7 @@ Public Class GameAudio
     End Sub
 
     ''' <summary>
-    ''' The player is closed but stays in the collection.
+    ''' The player is closed but stays in the collection, to be reused by the next sound.
     ''' </summary>
     Public Sub [Stop](ByVal playerId As Guid)
         If _AudioPlayers.Contains(playerId) Then
@@ -157,15 +157,16 @@ Public Class GameAudio
     End Sub
 
     ''' <summary>
-    ''' Returns the first finished non-looping player. A new player is created only below
+    ''' Returns the first finished non-looping or stopped player. A new player is created only below
     ''' MaximumAudioPlayers, and Nothing is returned when neither is possible.
     ''' </summary>
     Protected Function GetNextAudioPlayer(ByVal isLoop As Boolean, ByVal id As Guid) As System.Windows.Media.MediaPlayer
 
-        'First search for a reusable player. Will be one that has completed non-looping playback.
+        'First search for a reusable player. Will be one that has completed non-looping playback, or was stopped.
         Dim reusable As AudioPlayer = Nothing
         For Each audioPlayer As AudioPlayer In _AudioPlayers
-            ' Players without a known duration are never treated as reusable.
+            ' A player still opening has no known duration yet and is not reused. One closed by
+            ' Stop or StopAll has no source and is free again.
             If audioPlayer.NaturalDuration.HasTimeSpan Then
                 If Not audioPlayer.IsLoop AndAlso audioPlayer.Position >= audioPlayer.NaturalDuration.TimeSpan Then
                     audioPlayer.Close()
@@ -173,6 +174,9 @@ Public Class GameAudio
                     reusable = audioPlayer
                     Exit For
                 End If
+            ElseIf audioPlayer.Source Is Nothing Then
+                reusable = audioPlayer
+                Exit For
             End If
         Next
 

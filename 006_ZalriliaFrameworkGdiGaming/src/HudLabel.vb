@@ -130,10 +130,9 @@ Public Class HudLabel
         ' BackColor is Transparent.
         If _Text IsNot Nothing AndAlso _Text.Length > 0 Then
             Dim backColorBrush As New SolidBrush(_BackColor)
-            Dim textBrush As New SolidBrush(_TextColor)
             e.PaintEventArgs.Graphics.FillRectangle(backColorBrush, _LabelBounds)
-            e.PaintEventArgs.Graphics.DrawString(_Text, _Font, textBrush, _LabelBounds)
-            textBrush.Dispose()
+            ' Drawn with the same text engine and format flags that OnUpdate measures with.
+            TextRenderer.DrawText(e.PaintEventArgs.Graphics, _Text, _Font, _LabelBounds, _TextColor, _TextFormat)
             backColorBrush.Dispose()
         End If
     End Sub

@@ -233,11 +233,10 @@ Public Structure KeyboardStateInfo
 	''' modifier bit, is ignored without an error.
 	''' </summary>
 	Friend Sub SetKey(ByVal key As System.Windows.Forms.Keys, ByVal value As Boolean)
-		' Keys members that share a number reach the same Case, so only the field named on
-		' that Case line is written. Next and PageDown both land on PageDown, Capital on
-		' CapsLock, KanaMode on HangulMode, HanjaMode on KanjiMode, and Enter also catches
-		' Return. A second Case for the other name of a pair would never run, because Select
-		' Case stops at the first match.
+		' Keys members that share a number reach the same Case, so that Case line writes the
+		' field of every name of the number: the name lookup in Item may pick any of them. A
+		' second Case for the other name of a pair would never run, because Select Case stops
+		' at the first match.
 		Select Case key
 			Case Windows.Forms.Keys.None : Me.None = value
 			Case Windows.Forms.Keys.LButton : Me.LButton = value
@@ -250,32 +249,24 @@ Public Structure KeyboardStateInfo
 			Case Windows.Forms.Keys.Tab : Me.Tab = value
 			Case Windows.Forms.Keys.LineFeed : Me.LineFeed = value
 			Case Windows.Forms.Keys.Clear : Me.Clear = value
-			Case Windows.Forms.Keys.Enter : Me.Enter = value
+			Case Windows.Forms.Keys.Enter : Me.Enter = value : Me.Return = value
 			Case Windows.Forms.Keys.ShiftKey : Me.ShiftKey = value
 			Case Windows.Forms.Keys.ControlKey : Me.ControlKey = value
 			Case Windows.Forms.Keys.Menu : Me.Menu = value
 			Case Windows.Forms.Keys.Pause : Me.Pause = value
-			' Capital and CapsLock are the same value, and this writes the CapsLock field, not
-			' Capital.
-			Case Windows.Forms.Keys.Capital : Me.CapsLock = value
-			' KanaMode, HangulMode and HanguelMode are one value, and the HangulMode field is
-			' the one that gets written.
-			Case Windows.Forms.Keys.KanaMode : Me.HangulMode = value
+			Case Windows.Forms.Keys.Capital : Me.CapsLock = value : Me.Capital = value
+			Case Windows.Forms.Keys.KanaMode : Me.HangulMode = value : Me.HanguelMode = value : Me.KanaMode = value
 			Case Windows.Forms.Keys.JunjaMode : Me.JunjaMode = value
 			Case Windows.Forms.Keys.FinalMode : Me.FinalMode = value
-			' HanjaMode and KanjiMode are one value, and the KanjiMode field is the one that
-			' gets written.
-			Case Windows.Forms.Keys.HanjaMode : Me.KanjiMode = value
+			Case Windows.Forms.Keys.HanjaMode : Me.KanjiMode = value : Me.HanjaMode = value
 			Case Windows.Forms.Keys.Escape : Me.Escape = value
 			Case Windows.Forms.Keys.IMEConvert : Me.IMEConvert = value
 			Case Windows.Forms.Keys.IMENonconvert : Me.IMENonconvert = value
-			Case Windows.Forms.Keys.IMEAccept : Me.IMEAccept = value
+			Case Windows.Forms.Keys.IMEAccept : Me.IMEAccept = value : Me.IMEAceept = value
 			Case Windows.Forms.Keys.IMEModeChange : Me.IMEModeChange = value
 			Case Windows.Forms.Keys.Space : Me.Space = value
-			Case Windows.Forms.Keys.Prior : Me.Prior = value
-			' Next and PageDown are one value, and the PageDown field is the one that gets
-			' written.
-			Case Windows.Forms.Keys.Next : Me.PageDown = value
+			Case Windows.Forms.Keys.Prior : Me.Prior = value : Me.PageUp = value
+			Case Windows.Forms.Keys.Next : Me.PageDown = value : Me.Next = value
 			Case Windows.Forms.Keys.[End] : Me.End = value
 			Case Windows.Forms.Keys.Home : Me.Home = value
 			Case Windows.Forms.Keys.Left : Me.Left = value
@@ -285,7 +276,7 @@ Public Structure KeyboardStateInfo
 			Case Windows.Forms.Keys.Select : Me.Select = value
 			Case Windows.Forms.Keys.Print : Me.Print = value
 			Case Windows.Forms.Keys.Execute : Me.Execute = value
-			Case Windows.Forms.Keys.Snapshot : Me.Snapshot = value
+			Case Windows.Forms.Keys.Snapshot : Me.Snapshot = value : Me.PrintScreen = value
 			Case Windows.Forms.Keys.Insert : Me.Insert = value
 			Case Windows.Forms.Keys.Delete : Me.Delete = value
 			Case Windows.Forms.Keys.Help : Me.Help = value
@@ -395,19 +386,19 @@ Public Structure KeyboardStateInfo
 			Case Windows.Forms.Keys.SelectMedia : Me.SelectMedia = value
 			Case Windows.Forms.Keys.LaunchApplication1 : Me.LaunchApplication1 = value
 			Case Windows.Forms.Keys.LaunchApplication2 : Me.LaunchApplication2 = value
-			Case Windows.Forms.Keys.OemSemicolon : Me.OemSemicolon = value
+			Case Windows.Forms.Keys.OemSemicolon : Me.OemSemicolon = value : Me.Oem1 = value
 			Case Windows.Forms.Keys.Oemplus : Me.Oemplus = value
 			Case Windows.Forms.Keys.Oemcomma : Me.Oemcomma = value
 			Case Windows.Forms.Keys.OemMinus : Me.OemMinus = value
 			Case Windows.Forms.Keys.OemPeriod : Me.OemPeriod = value
-			Case Windows.Forms.Keys.Oem2 : Me.Oem2 = value
-			Case Windows.Forms.Keys.Oem3 : Me.Oem3 = value
-			Case Windows.Forms.Keys.Oem4 : Me.Oem4 = value
-			Case Windows.Forms.Keys.OemPipe : Me.OemPipe = value
-			Case Windows.Forms.Keys.OemCloseBrackets : Me.OemCloseBrackets = value
-			Case Windows.Forms.Keys.OemQuotes : Me.OemQuotes = value
+			Case Windows.Forms.Keys.Oem2 : Me.Oem2 = value : Me.OemQuestion = value
+			Case Windows.Forms.Keys.Oem3 : Me.Oem3 = value : Me.Oemtilde = value
+			Case Windows.Forms.Keys.Oem4 : Me.Oem4 = value : Me.OemOpenBrackets = value
+			Case Windows.Forms.Keys.OemPipe : Me.OemPipe = value : Me.Oem5 = value
+			Case Windows.Forms.Keys.OemCloseBrackets : Me.OemCloseBrackets = value : Me.Oem6 = value
+			Case Windows.Forms.Keys.OemQuotes : Me.OemQuotes = value : Me.Oem7 = value
 			Case Windows.Forms.Keys.Oem8 : Me.Oem8 = value
-			Case Windows.Forms.Keys.Oem102 : Me.Oem102 = value
+			Case Windows.Forms.Keys.Oem102 : Me.Oem102 = value : Me.OemBackslash = value
 			Case Windows.Forms.Keys.ProcessKey : Me.ProcessKey = value
 			Case Windows.Forms.Keys.Packet : Me.Packet = value
 			Case Windows.Forms.Keys.Attn : Me.Attn = value

@@ -9,6 +9,14 @@ Partial Class RenderCanvas
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
             End If
+            If disposing Then
+                _Buffer1?.Dispose()
+                _Buffer2?.Dispose()
+                Dim lostImage As Image = Nothing
+                Do While _LostBuffers.TryDequeue(lostImage)
+                    lostImage.Dispose()
+                Loop
+            End If
         Finally
             MyBase.Dispose(disposing)
         End Try

@@ -137,8 +137,9 @@ Public Class RenderCanvas
     End Sub
 
     Private Function GetNewBufferImage() As Image
-        ' Buffers match DisplayRectangle, so OnPaint can draw them unscaled at the origin.
-        Return New Bitmap(DisplayRectangle.Width, DisplayRectangle.Height, Imaging.PixelFormat.Format32bppArgb)
+        ' Buffers match DisplayRectangle, so OnPaint can draw them unscaled at the origin. A bitmap
+        ' needs at least one pixel each way, so a canvas shrunk to nothing keeps a 1x1 buffer.
+        Return New Bitmap(Math.Max(DisplayRectangle.Width, 1), Math.Max(DisplayRectangle.Height, 1), Imaging.PixelFormat.Format32bppArgb)
     End Function
 
 #End Region

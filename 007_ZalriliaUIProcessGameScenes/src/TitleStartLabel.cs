@@ -23,6 +23,7 @@ namespace Zalrilia.UI.Process.GameScenes
             base.OnDraw(e);
             var shadow = new System.Drawing.SolidBrush(System.Drawing.Color.FromArgb(_AlphaDelta,
                                                 System.Drawing.Color.DarkGray));
+            shadow.Dispose();
         }
     }
 }

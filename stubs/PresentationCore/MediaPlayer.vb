@@ -11,6 +11,7 @@ Namespace System.Windows.Media
 
 #Region "Private Member Variables"
         Private _HasAudio As Boolean
+        Private _Source As Uri
         Private _NaturalDuration As Duration
         ''' <summary>
         ''' The position reached when the clock was last stopped or moved.
@@ -26,6 +27,15 @@ Namespace System.Windows.Media
         Public ReadOnly Property HasAudio As Boolean
             Get
                 Return _HasAudio
+            End Get
+        End Property
+
+        ''' <summary>
+        ''' The opened file, from Open until Close.
+        ''' </summary>
+        Public ReadOnly Property Source As Uri
+            Get
+                Return _Source
             End Get
         End Property
 
@@ -56,6 +66,7 @@ Namespace System.Windows.Media
 #Region "Public Methods"
         Public Sub Open(ByVal source As Uri)
             Close()
+            _Source = source
             Try
                 _NaturalDuration = ReadWaveDuration(File.ReadAllBytes(source.LocalPath))
                 _HasAudio = True
@@ -81,6 +92,7 @@ Namespace System.Windows.Media
         Public Sub Close()
             [Stop]()
             _HasAudio = False
+            _Source = Nothing
             _NaturalDuration = New Duration
         End Sub
 #End Region

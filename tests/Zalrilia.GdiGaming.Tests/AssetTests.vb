@@ -16,6 +16,9 @@ Public Class AssetTests
         Assert.Equal(2.5F, assets.GetSingleAsset("Speed"))
         Assert.True(assets.GetFlagAsset("Sound"))
         Assert.Throws(Of ArgumentException)(Function() assets.GetIntegerAsset("Title"))
+
+        Dim lineFeedOnly As AssetManager = LoadConfig("zal_lf", "#Lives=4" & vbLf & "@Title=Zalrilia")
+        Assert.Equal(4, lineFeedOnly.GetIntegerAsset("Lives"))
     End Sub
 
     <Fact>

@@ -59,6 +59,11 @@ Public Class AudioTests
         Thread.Sleep(700)
         audio.OnUpdate(Update)
         Assert.True(audio.IsPlaying(second))
+
+        audio.Stop(second)
+        Dim third As Guid = audio.Play("zal_long", True)
+        audio.OnUpdate(Update)
+        Assert.True(audio.IsPlaying(third))
     End Sub
 
     <Fact>

@@ -58,12 +58,24 @@ Public Class EngineTests
         Dim engine As New GameEngine With {.Canvas = canvas}
 
         canvas.PressKey(Keys.A)
+        canvas.PressKey(Keys.Enter)
         canvas.PressButton(MouseButtons.Left)
 
         Assert.True(engine.Input.KeyboardState(Keys.A))
+        Assert.True(engine.Input.KeyboardState(Keys.Enter))
         Assert.False(engine.Input.KeyboardState(Keys.B))
         Assert.True(engine.Input.MouseState(MouseButtons.Left))
         Assert.False(engine.Input.MouseState(MouseButtons.Right))
+    End Sub
+
+    <Fact>
+    Public Sub CanvasShrunkToNothingStillSwapsItsBuffers()
+        Dim canvas As New RenderCanvas
+
+        canvas.Size = Size.Empty
+        canvas.UpdateFrame()
+
+        Assert.NotSame(canvas.GetDrawBuffer(), canvas.GetDisplayBuffer())
     End Sub
 
     <Fact>

@@ -10,19 +10,20 @@ namespace ZENRIVAN.Framework
     {
 
         /// <summary>
-        /// Returns yyyyMMddHH, e.g. 5 March 2024 at 9h gives "2024030509". Each field reads
-        /// DateTime.Now again, so a call across an hour or day boundary can mix values.
+        /// Returns yyyyMMddHH, e.g. 5 March 2024 at 9h gives "2024030509". All fields come from one
+        /// reading of the clock.
         /// </summary>
         public static string GetDateTimeToHourString()
         {
-            string _dia = System.DateTime.Now.Day.ToString();
+            DateTime now = System.DateTime.Now;
+            string _dia = now.Day.ToString();
             if (_dia.Length < 2) { _dia = "0" + _dia; }
-            string _mes = System.DateTime.Now.Month.ToString();
+            string _mes = now.Month.ToString();
             if (_mes.Length < 2) { _mes = "0" + _mes; }
-            string _hora = System.DateTime.Now.Hour.ToString();
+            string _hora = now.Hour.ToString();
             if (_hora.Length < 2) { _hora = "0" + _hora; }
 
-            return System.DateTime.Now.Year.ToString() + _mes + _dia + _hora;
+            return now.Year.ToString() + _mes + _dia + _hora;
         }
 
         /// <summary>
@@ -30,16 +31,17 @@ namespace ZENRIVAN.Framework
         /// </summary>
         public static string GetDateTimeJustMinutesString()
         {
-            string _dia = System.DateTime.Now.Day.ToString();
+            DateTime now = System.DateTime.Now;
+            string _dia = now.Day.ToString();
             if (_dia.Length < 2) { _dia = "0" + _dia; }
-            string _mes = System.DateTime.Now.Month.ToString();
+            string _mes = now.Month.ToString();
             if (_mes.Length < 2) { _mes = "0" + _mes; }
-            string _hora = System.DateTime.Now.Hour.ToString();
+            string _hora = now.Hour.ToString();
             if (_hora.Length < 2) { _hora = "0" + _hora; }
-            string _minuto = System.DateTime.Now.Minute.ToString();
+            string _minuto = now.Minute.ToString();
             if (_minuto.Length < 2) { _minuto = "0" + _minuto; }
 
-            return System.DateTime.Now.Year.ToString() + _mes + _dia + _hora + _minuto;
+            return now.Year.ToString() + _mes + _dia + _hora + _minuto;
 
         }
 
@@ -67,18 +69,19 @@ namespace ZENRIVAN.Framework
         /// </summary>
         public static string GetDateTimeString()
         {
-            string _dia = System.DateTime.Now.Day.ToString();
+            DateTime now = System.DateTime.Now;
+            string _dia = now.Day.ToString();
             if (_dia.Length < 2) { _dia = "0" + _dia; }
-            string _mes = System.DateTime.Now.Month.ToString();
+            string _mes = now.Month.ToString();
             if (_mes.Length < 2) { _mes = "0" + _mes; }
-            string _hora = System.DateTime.Now.Hour.ToString();
+            string _hora = now.Hour.ToString();
             if (_hora.Length < 2) { _hora = "0" + _hora; }
-            string _minuto = System.DateTime.Now.Minute.ToString();
+            string _minuto = now.Minute.ToString();
             if (_minuto.Length < 2) { _minuto = "0" + _minuto; }
-            string _segundo = System.DateTime.Now.Second.ToString();
+            string _segundo = now.Second.ToString();
             if (_segundo.Length < 2) { _segundo = "0" + _segundo; }
 
-            return System.DateTime.Now.Year.ToString() + _mes + _dia + _hora + _minuto + _segundo;
+            return now.Year.ToString() + _mes + _dia + _hora + _minuto + _segundo;
 
         }
 
