@@ -215,11 +215,12 @@ namespace Zalrilia.Data
                 Directory.CreateDirectory(finfo.Directory.FullName);
                 // File.Create truncates an existing file, so a save replaces the previous record
                 // with the same id.
-                FileStream fs = File.Create(TargetXmlFullPath);
-                // Saving the file
-                  xSerializer.Serialize(fs, t);
-                // Not reached when serialization throws, which leaves the stream open.
-                fs.Close();
+                // The stream is closed even when serialization throws.
+                using (FileStream fs = File.Create(TargetXmlFullPath))
+                {
+                    // Saving the file
+                    xSerializer.Serialize(fs, t);
+                }
             }
             catch (Exception ex)
             {

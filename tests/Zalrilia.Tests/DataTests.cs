@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Specialized;
-using System.IO;
 using System.Linq;
 using System.Text.RegularExpressions;
 using Xunit;
@@ -61,36 +60,6 @@ namespace Zalrilia.Tests
             Assert.Contains("xmlstoreroot", Assert.ThrowsAny<Exception>(() => new ZalriliaConfigurationContext(new NameValueCollection())).Message);
             Assert.Contains("xmlstoreroot", Assert.ThrowsAny<Exception>(() => new ZalriliaConfigurationContext(blank)).Message);
             Assert.Equal("store", new ZalriliaConfigurationContext(new NameValueCollection { { "xmlstoreroot", " store " } }).Xmlstoreroot);
-        }
-
-        [Fact]
-        public void StoreWithoutItsRootSettingFailsNamingTheSetting()
-        {
-            string config = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sans-xmlstoreroot.config");
-            File.WriteAllText(config, "<configuration />");
-            AppDomain domain = AppDomain.CreateDomain("sans-xmlstoreroot", null,
-                new AppDomainSetup { ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, ConfigurationFile = config });
-            try
-            {
-                domain.DoCallBack(OpenStore);
-                Assert.Contains("Please provide xmlstoreroot", (string)domain.GetData("erreur"));
-            }
-            finally
-            {
-                AppDomain.Unload(domain);
-            }
-        }
-
-        static void OpenStore()
-        {
-            try
-            {
-                new GamerDataDAC();
-            }
-            catch (Exception ex)
-            {
-                AppDomain.CurrentDomain.SetData("erreur", ex.ToString());
-            }
         }
 
         [Fact]
