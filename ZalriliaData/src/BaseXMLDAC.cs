@@ -137,10 +137,7 @@ namespace Zalrilia.Data
                 setData(id, tagdir);
             try
             {
-                T retour = default(T);
-                retour = CreateFromXml(TargetXmlFullPath);
-
-                return retour;
+                return CreateFromXml(TargetXmlFullPath);
             }
             catch (Exception e)
             {
@@ -156,16 +153,12 @@ namespace Zalrilia.Data
         /// </summary>
         internal static T CreateFromXml(String xmlFile)
         {
-            T retour = default(T);
             XmlSerializer xSerializer = new XmlSerializer(typeof(T));
-            String fullXmlFile = Path.GetFullPath(xmlFile);
 
-            using (var sreader = File.OpenText(@xmlFile))
+            using (var sreader = File.OpenText(xmlFile))
             {
-                retour = (T)xSerializer.Deserialize(sreader);
-
+                return (T)xSerializer.Deserialize(sreader);
             }
-            return retour;
         }
 
         public bool ArchiveData { get; set; }

@@ -149,8 +149,6 @@ namespace ZENRIVAN.Framework
 
         public static string CreateCleanFileName(string sourceString, string replaceChar)
         {
-            // String.Empty and "" are the same value, so this line has no effect.
-            if (replaceChar == String.Empty) { replaceChar = ""; }
             String saida = sourceString;
             try
             {
