@@ -25,12 +25,12 @@ namespace Zalrilia.Entities
 
         public void Add(Habilete item)
         {
-            ((ICollection<Habilete>)Habiletes).Add(item);
+            Habiletes.Add(item);
         }
 
         public void Clear()
         {
-            ((ICollection<Habilete>)Habiletes).Clear();
+            Habiletes.Clear();
         }
 
         /// <summary>
@@ -39,17 +39,17 @@ namespace Zalrilia.Entities
         /// </summary>
         public bool Contains(Habilete item)
         {
-            return ((ICollection<Habilete>)Habiletes).Contains(item);
+            return Habiletes.Contains(item);
         }
 
         public void CopyTo(Habilete[] array, int arrayIndex)
         {
-            ((ICollection<Habilete>)Habiletes).CopyTo(array, arrayIndex);
+            Habiletes.CopyTo(array, arrayIndex);
         }
 
         public IEnumerator<Habilete> GetEnumerator()
         {
-            return ((ICollection<Habilete>)Habiletes).GetEnumerator();
+            return Habiletes.GetEnumerator();
         }
 
         /// <summary>
@@ -57,12 +57,12 @@ namespace Zalrilia.Entities
         /// </summary>
         public bool Remove(Habilete item)
         {
-            return ((ICollection<Habilete>)Habiletes).Remove(item);
+            return Habiletes.Remove(item);
         }
 
         IEnumerator IEnumerable.GetEnumerator()
         {
-            return ((IEnumerable<Habilete>)Habiletes).GetEnumerator();
+            return Habiletes.GetEnumerator();
         }
     }
 }

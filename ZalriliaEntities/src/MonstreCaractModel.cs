@@ -22,8 +22,8 @@ namespace Zalrilia.Entities
         }
 
         /// <summary>
-        /// The argument order differs from the property order: life, energy, regen, attack,
-        /// defense, then will.
+        /// The arguments follow the property order: life, energy, regen, attack, defense, then
+        /// will.
         /// </summary>
         public MonstreCaractModel(int pVie, int pEnergie, int regenEnergie, int attaque, int defense, int volonte) : this(pVie, pEnergie, regenEnergie, attaque, defense)
         {

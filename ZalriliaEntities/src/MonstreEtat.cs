@@ -12,10 +12,10 @@ namespace Zalrilia.Entities
         /// <summary>
         /// Leaves EtatType unchanged and only resets the timing.
         /// </summary>
-        public void ChangerEtat(ElementsDeCombat.AffecteQuand affecteQuand, int nbITeration)
+        public void ChangerEtat(ElementsDeCombat.AffecteQuand affecteQuand, int nbIteration)
         {
             this.EtatAffecteQuand = affecteQuand;
-            this.NbIterationEtat = nbITeration;
+            this.NbIterationEtat = nbIteration;
         }
 
         /// <summary>

@@ -35,12 +35,12 @@ namespace Zalrilia.Entities
 
         public void Add(MonstreBase item)
         {
-            ((ICollection<MonstreBase>)monstres).Add(item);
+            monstres.Add(item);
         }
 
         public void Clear()
         {
-            ((ICollection<MonstreBase>)monstres).Clear();
+            monstres.Clear();
         }
 
         /// <summary>
@@ -48,17 +48,17 @@ namespace Zalrilia.Entities
         /// </summary>
         public bool Contains(MonstreBase item)
         {
-            return ((ICollection<MonstreBase>)monstres).Contains(item);
+            return monstres.Contains(item);
         }
 
         public void CopyTo(MonstreBase[] array, int arrayIndex)
         {
-            ((ICollection<MonstreBase>)monstres).CopyTo(array, arrayIndex);
+            monstres.CopyTo(array, arrayIndex);
         }
 
         public IEnumerator<MonstreBase> GetEnumerator()
         {
-            return ((ICollection<MonstreBase>)monstres).GetEnumerator();
+            return monstres.GetEnumerator();
         }
 
         /// <summary>
@@ -66,12 +66,12 @@ namespace Zalrilia.Entities
         /// </summary>
         public bool Remove(MonstreBase item)
         {
-            return ((ICollection<MonstreBase>)monstres).Remove(item);
+            return monstres.Remove(item);
         }
 
         IEnumerator IEnumerable.GetEnumerator()
         {
-            return ((IEnumerable<MonstreBase>)monstres).GetEnumerator();
+            return monstres.GetEnumerator();
         }
     }
 }

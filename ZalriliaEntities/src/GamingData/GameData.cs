@@ -8,7 +8,7 @@ namespace Zalrilia.Entities.GamingData
     public class GameData
     {
         public MonstreBase MonstreJoueur { get; set; }
-        public MonstreBase MontreOpposant { get; set; }
+        public MonstreBase MonstreOpposant { get; set; }
         public Gamer Gamer { get; set; }
     }
 }
