@@ -52,14 +52,14 @@ namespace Zalrilia.UI.Process.GameScenes
 
                 // An alpha of 48 out of 255 (about 19%) keeps both stripe colors faint, so the
                 // background still shows through.
-                System.Drawing.Drawing2D.HatchBrush gradientBrush =
+                System.Drawing.Drawing2D.HatchBrush hatchBrush =
                     new System.Drawing.Drawing2D.HatchBrush(
                         System.Drawing.Drawing2D.HatchStyle.LightHorizontal,
                         System.Drawing.Color.FromArgb(48, System.Drawing.Color.WhiteSmoke),
                         System.Drawing.Color.FromArgb(48, System.Drawing.Color.DarkGray));
-                e.PaintEventArgs.Graphics.FillRectangle(gradientBrush, e.PaintEventArgs.ClipRectangle);
+                e.PaintEventArgs.Graphics.FillRectangle(hatchBrush, e.PaintEventArgs.ClipRectangle);
                 // A new brush is made on every draw, so it is released here each time.
-                gradientBrush.Dispose();
+                hatchBrush.Dispose();
             }
         }
 
