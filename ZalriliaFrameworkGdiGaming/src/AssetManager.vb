@@ -80,7 +80,7 @@ Public Class AssetManager
     ''' Removes only String() entries, so later GetDefinitionFile calls read the .gdf files from
     ''' disk again. Other asset types are kept.
     ''' </summary>
-    Public Sub ClearDefinitonFileCache()
+    Public Sub ClearDefinitionFileCache()
         _CachedResources.Clear(Of String())()
     End Sub
 

@@ -85,7 +85,6 @@ Public Class ScrollingBackground
 #Region "Events"
     Protected Friend Overrides Sub OnDraw(ByVal e As Zalrilia.Framework.GdiGaming.DrawEventArgs)
         Dim image As Drawing.Image = e.Engine.CurrentScene.GetImageAsset(_BackgroundImage)
-        Dim displayRect As Drawing.Rectangle = e.Engine.Canvas.DisplayRectangle
 
         'Draw the scrolling background
         Dim scrollPoint As System.Drawing.Point = _ScrollDelta.ToPoint
@@ -119,7 +118,6 @@ Public Class ScrollingBackground
         Dim image As Drawing.Image = e.Engine.CurrentScene.GetImageAsset(_BackgroundImage)
         ' Scrolling wraps on the image dimensions captured here, not on the canvas size.
         _SourceBounds = New Drawing.Rectangle(0, 0, image.Width, image.Height)
-        image = Nothing
         MyBase.OnLoad(e)
     End Sub
 

@@ -13,7 +13,6 @@ Public Class StaticBackground
             Dim displayRect As Drawing.Rectangle = e.Engine.Canvas.DisplayRectangle
             'Draw the background
             e.PaintEventArgs.Graphics.DrawImage(image, displayRect, 0, 0, image.Width, image.Height, GraphicsUnit.Pixel)
-            image = Nothing
         End If
 
         'Draw anything else

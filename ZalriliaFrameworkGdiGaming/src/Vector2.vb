@@ -65,11 +65,9 @@ Public Structure Vector2
     End Function
 
     Public Shared Function GetNormalized(source As Vector2) As Vector2
-        Dim result As Vector2
         Dim length As Single = GetMagnitude(source)
         ' A zero vector has length 0, so both components become NaN.
-        result = New Vector2(source.X / length, source.Y / length)
-        Return result
+        Return New Vector2(source.X / length, source.Y / length)
     End Function
 
     Public Shared Function GetRadiansTo(source As Vector2, target As Vector2) As Single
@@ -167,13 +165,11 @@ Public Structure Vector2
     Public Function ToPoint() As Point
         ' CInt rounds half to even, so 2.5 becomes 2 and 3.5 becomes 4. Values outside the Integer
         ' range throw OverflowException.
-        Dim result As New Point(CInt(X), CInt(Y))
-        Return result
+        Return New Point(CInt(X), CInt(Y))
     End Function
 
     Public Function ToPointF() As PointF
-        Dim result As New PointF(X, Y)
-        Return result
+        Return New PointF(X, Y)
     End Function
 
     Public Overrides Function ToString() As String
@@ -199,52 +195,44 @@ Public Structure Vector2
     End Operator
 
     Public Shared Operator +(source As Vector2, target As Vector2) As Vector2
-        Dim result As New Vector2(source.X + target.X, source.Y + target.Y)
-        Return result
+        Return New Vector2(source.X + target.X, source.Y + target.Y)
     End Operator
 
     Public Shared Operator -(source As Vector2, target As Vector2) As Vector2
-        Dim result As New Vector2(source.X - target.X, source.Y - target.Y)
-        Return result
+        Return New Vector2(source.X - target.X, source.Y - target.Y)
     End Operator
 
     ''' <summary>
     ''' Component-wise product, not the dot product.
     ''' </summary>
     Public Shared Operator *(source As Vector2, target As Vector2) As Vector2
-        Dim result As New Vector2(source.X * target.X, source.Y * target.Y)
-        Return result
+        Return New Vector2(source.X * target.X, source.Y * target.Y)
     End Operator
 
     ''' <summary>
     ''' Division by a zero component gives Infinity or NaN instead of throwing.
     ''' </summary>
     Public Shared Operator /(source As Vector2, target As Vector2) As Vector2
-        Dim result As New Vector2(source.X / target.X, source.Y / target.Y)
-        Return result
+        Return New Vector2(source.X / target.X, source.Y / target.Y)
     End Operator
 
     ''' <summary>
     ''' The scalar is applied to both components.
     ''' </summary>
     Public Shared Operator +(source As Vector2, target As Single) As Vector2
-        Dim result As New Vector2(source.X + target, source.Y + target)
-        Return result
+        Return New Vector2(source.X + target, source.Y + target)
     End Operator
 
     Public Shared Operator -(source As Vector2, target As Single) As Vector2
-        Dim result As New Vector2(source.X - target, source.Y - target)
-        Return result
+        Return New Vector2(source.X - target, source.Y - target)
     End Operator
 
     Public Shared Operator *(source As Vector2, target As Single) As Vector2
-        Dim result As New Vector2(source.X * target, source.Y * target)
-        Return result
+        Return New Vector2(source.X * target, source.Y * target)
     End Operator
 
     Public Shared Operator /(source As Vector2, target As Single) As Vector2
-        Dim result As New Vector2(source.X / target, source.Y / target)
-        Return result
+        Return New Vector2(source.X / target, source.Y / target)
     End Operator
 
     Public Shared Operator >(source As Vector2, target As Vector2) As Boolean
@@ -275,13 +263,11 @@ Public Structure Vector2
     End Operator
 
     Public Shared Widening Operator CType(source As PointF) As Vector2
-        Dim result As New Vector2(source.X, source.Y)
-        Return result
+        Return New Vector2(source.X, source.Y)
     End Operator
 
     Public Shared Widening Operator CType(source As Point) As Vector2
-        Dim result As New Vector2(source.X, source.Y)
-        Return result
+        Return New Vector2(source.X, source.Y)
     End Operator
 
 #End Region
@@ -296,12 +282,12 @@ Public Structure Vector2
     ''' Compares 0 for unequal vectors with equal magnitude and equal X+Y. Example: (1,0) and (0,1).
     ''' </summary>
     Public Overloads Function CompareTo(other As Vector2) As Integer Implements IComparable(Of Vector2).CompareTo
-        Dim myMaginute As Single = Magnitude()
+        Dim myMagnitude As Single = Magnitude()
         Dim otherMagnitude As Single = other.Magnitude()
-        If myMaginute = otherMagnitude Then
+        If myMagnitude = otherMagnitude Then
             Return (X + Y).CompareTo(other.X + other.Y)
         Else
-            Return myMaginute.CompareTo(otherMagnitude)
+            Return myMagnitude.CompareTo(otherMagnitude)
         End If
     End Function
 
